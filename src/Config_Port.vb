@@ -8,15 +8,7 @@ Public Class Config_Port
 		' The Me.InitializeComponent call is required for Windows Forms designer support.
 		Me.InitializeComponent()
 		
-		'open file and read Port values
-		FileOpen(1, "ports.ini", OpenMode.Input)
-		' Fields are read in the same order Button1Click writes them; ports.ini must already exist
-		' or FileOpen throws.
-		Input(1, PuertoCOD1)
-		Input(1, PuertoCOD2)
-		Input(1, PuertoCOD3)
-		Input(1, PuertoLFS)
-		FileClose(1)
+		CargarPuertos()
 		'write values
 		textPuertoCOD1.Text=PuertoCOD1
 		textPuertoCOD2.Text=PuertoCOD2

@@ -100,6 +100,9 @@ Partial Class Config_iFP
 		'
 		Me.puertobuscar.BaudRate = 115200
 		Me.puertobuscar.DtrEnable = true
+		' Under Mono, ReadExisting waits for data when none has arrived; this bounds the wait on a
+		' port where no device answers.
+		Me.puertobuscar.ReadTimeout = 100
 		'
 		'puerto
 		'

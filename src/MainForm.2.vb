@@ -11,6 +11,8 @@ Partial Public Class MainForm
         sdk = New iRacingSDK()
 
         InitializeComponent()
+        ' The UDP games listen on the ports that ports.ini holds.
+        CargarPuertos()
         ' The form is shown and repainted by each Me.Update, because the scan blocks the UI
         ' thread. Without this, the loading label would never appear.
         Me.Show()

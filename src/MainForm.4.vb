@@ -228,4 +228,102 @@ Partial Public Class MainForm
             If checkAuto.Checked Then Timer_AutoMode.Enabled = True
         End Try
     End Function
+
+    ''' <summary>
+    ''' Reads the telemetry mapping named Mapname, in the shared-memory plugin's layout: vehicle
+    ''' records of 1888 bytes from offset 16. The record read is the one in PlayerSlot, which
+    ''' ReadMemoryMappedFileRFactor2SC finds. Temperatures come in Kelvin and the speed as a local
+    ''' velocity vector in metres per second.
+    ''' </summary>
+    Public Function ReadMemoryMappedFileRFactor2(Mapname As String) As Boolean
+        Dim bytes() As Byte
+        Dim temperaturas(7) As Single
+        Try
+            Using MemoryMappedFileRFactor2 As System.IO.MemoryMappedFiles.MemoryMappedFile = System.IO.MemoryMappedFiles.MemoryMappedFile.OpenExisting(Mapname)
+                Dim vehiculo As Integer = 16 + (PlayerSlot * 1888)
+                Using accessor1 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 184, 24)
+                    ReDim bytes(23)
+                    accessor1.ReadArray(0, bytes, 0, bytes.Length)
+                    ' The speed is the length of the x, y, z velocity, times 3.6 for km/h.
+                    velocidad = CInt(Math.Sqrt(BitConverter.ToDouble(bytes, 0) ^ 2 + BitConverter.ToDouble(bytes, 8) ^ 2 + BitConverter.ToDouble(bytes, 16) ^ 2) * 3.6)
+                End Using
+                Using accessor2 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 352, 4)
+                    ReDim bytes(3)
+                    accessor2.ReadArray(0, bytes, 0, bytes.Length)
+                    marcha = BitConverter.ToInt32(bytes, 0)
+                    sMarcha = marcha.ToString
+                    If sMarcha = "0" Then sMarcha = "n"
+                    If sMarcha = "-1" Then sMarcha = "r"
+                End Using
+                Using accessor3 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 356, 24)
+                    ReDim bytes(23)
+                    accessor3.ReadArray(0, bytes, 0, bytes.Length)
+                    ' Engine rpm, water and oil temperature (in Celsius here) follow each other.
+                    revoluciones = CInt(BitConverter.ToDouble(bytes, 0))
+                    WaterTempCelsius = CInt(BitConverter.ToDouble(bytes, 8))
+                    OilTempCelsius = CInt(BitConverter.ToDouble(bytes, 16))
+                End Using
+                Using accessor4 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 524, 16)
+                    ReDim bytes(15)
+                    accessor4.ReadArray(0, bytes, 0, bytes.Length)
+                    fuellevel = Format(BitConverter.ToDouble(bytes, 0), "0.00")
+                    maxrevoluciones = CInt(BitConverter.ToDouble(bytes, 8))
+                End Using
+                Using accessor5 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 608, 8)
+                    ReDim bytes(7)
+                    accessor5.ReadArray(0, bytes, 0, bytes.Length)
+                    fuelcapacity = CInt(BitConverter.ToDouble(bytes, 0))
+                End Using
+                ' Four wheel records of 260 bytes from 848, in the order FL, FR, RL, RR: the brake
+                ' temperature at 24 and the tread's left, centre and right temperatures at 128.
+                For rueda As Integer = 0 To 3
+                    Using accessor6 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 24, 8)
+                        ReDim bytes(7)
+                        accessor6.ReadArray(0, bytes, 0, bytes.Length)
+                        temperaturas(4 + rueda) = CInt(BitConverter.ToDouble(bytes, 0) - 273.15)
+                    End Using
+                    Using accessor7 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 128, 24)
+                        ReDim bytes(23)
+                        accessor7.ReadArray(0, bytes, 0, bytes.Length)
+                        temperaturas(rueda) = CInt((BitConverter.ToDouble(bytes, 0) + BitConverter.ToDouble(bytes, 8) + BitConverter.ToDouble(bytes, 16)) / 3 - 273.15)
+                    End Using
+                Next
+                TyreTempFL = temperaturas(0)
+                TyreTempFR = temperaturas(1)
+                TyreTempRL = temperaturas(2)
+                TyreTempRR = temperaturas(3)
+                BrakeTempFL = temperaturas(4)
+                BrakeTempFR = temperaturas(5)
+                BrakeTempRL = temperaturas(6)
+                BrakeTempRR = temperaturas(7)
+
+                label2.Text = "Connected to game"
+                StatusGame.BackColor = Color.Green
+            End Using
+        Catch ex As FileNotFoundException
+            textBox2.AppendText("rFactor 2 Telemetry: memory mapped file does not exist." & vbNewLine)
+            label2.Text = "Disconnected from game"
+            StatusGame.BackColor = Color.Red
+            Timer_rFactor2.Enabled = False
+            Timer_rFactor2_SC.Enabled = False
+            Timer_ConvertData.Enabled = False
+            TimerCOM_D1.Enabled = False
+            TimerCOM_D2.Enabled = False
+            TimerCOM_D2LOW.Enabled = False
+            TimerCOM_T1.Enabled = False
+            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+        Catch ex As Exception
+            textBox2.AppendText("rFactor 2 Telemetry: memory mapped file exception." & vbNewLine)
+            label2.Text = "Disconnected from game"
+            StatusGame.BackColor = Color.Red
+            Timer_rFactor2.Enabled = False
+            Timer_rFactor2_SC.Enabled = False
+            Timer_ConvertData.Enabled = False
+            TimerCOM_D1.Enabled = False
+            TimerCOM_D2.Enabled = False
+            TimerCOM_D2LOW.Enabled = False
+            TimerCOM_T1.Enabled = False
+            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+        End Try
+    End Function
 End Class

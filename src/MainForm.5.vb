@@ -347,7 +347,7 @@ Partial Public Class MainForm
 					Dim byteArrayBestLap(3) As Byte
 					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayBestLap, 0, byteArrayBestLap.Length)
 					nBestLapTime = BitConverter.ToInt32(byteArrayBestLap, 0)
-					If (BestLapTime = -1) Then BestLapTime = 0
+					If (nBestLapTime = -1) Then nBestLapTime = 0
 					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nBestLapTime))
 					' sBestLapTime is the same time without separators, for example "0123456",
 					' while sBestLapTimeComp is "01:23.456".

@@ -152,7 +152,7 @@ Sub Timer_rFactor2_SCTick(sender As Object, e As EventArgs)
 End Sub
 
 Sub Timer10Tick(sender As Object, e As EventArgs)
-	ReadMemoryMappedFilePCars2("$pcars2$")
+	ReadMemoryMappedFilePCars("$pcars2$")
 End Sub
 
 ''' <summary>

@@ -4,16 +4,35 @@ Imports System.Collections.Concurrent
 Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
+	''' <summary>
+	''' The message that the wheel dashboard (D1, D3, D4) and the tachometer (T1) both get.
+	''' </summary>
+	Function MensajeVolante() As String
+		' The fields are joined with no separator, so their order and each string's length
+		' make up the message the receiver reads.
+		Return "i"& sVelocidad & sMarcha & sRevoluciones & sMaxRevoluciones & sfuellevel & sTyreTempFL & sTyreTempFR _
+		&sTyreTempRL & sTyreTempRR & sBrakeTempFL & sBrakeTempFR & sBrakeTempRL & sBrakeTempRR & sOilTempCelsius _
+		& sWaterTempCelsius & sAmbientTemp & sTrackTemp & sAeroDamage & sEngineDamage & sSuspDamageFL & sSuspDamageFR & sSuspDamageRL _
+		& sSuspDamageRR & sBrakeDamageFL & sBrakeDamageFR & sBrakeDamageRL & sBrakeDamageRR & sTyreGripFL & sTyreGripFR & sTyreGripRL _
+		& sTyreGripRR & sBestLapTime & sSplitTime & sSplitTimeAhead & sSplitTimeBehind & sFuelLastLap & sFuelForLaps & sTyrePresFL & sTyrePresFR _
+		& sTyrePresRL & sTyrePresRR
+	End Function
+
+	Sub TimerCOM_D1Tick(sender As Object, e As EventArgs)
+		Try
+			Dim mensaje As String = MensajeVolante()
+			puerto.WriteLine(mensaje)
+			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
+		Catch ex As Exception
+			TextBox2.AppendText("D1: Serial port writting error." & vbCrLf)
+		End Try
+	End Sub
+
 	Sub TimerCOM_T1Tick(sender As Object, e As EventArgs)
 		Try
-			' The fields are joined with no separator, so their order and each string's length
-			' make up the message the receiver reads.
-			puerto2.WriteLine("i"& sVelocidad & sMarcha & sRevoluciones & sMaxRevoluciones & sfuellevel & sTyreTempFL & sTyreTempFR _
-			&sTyreTempRL & sTyreTempRR & sBrakeTempFL & sBrakeTempFR & sBrakeTempRL & sBrakeTempRR & sOilTempCelsius _
-			& sWaterTempCelsius & sAmbientTemp & sTrackTemp & sAeroDamage & sEngineDamage & sSuspDamageFL & sSuspDamageFR & sSuspDamageRL _
-			& sSuspDamageRR & sBrakeDamageFL & sBrakeDamageFR & sBrakeDamageRL & sBrakeDamageRR & sTyreGripFL & sTyreGripFR & sTyreGripRL _
-			& sTyreGripRR & sBestLapTime & sSplitTime & sSplitTimeAhead & sSplitTimeBehind & sFuelLastLap & sFuelForLaps & sTyrePresFL & sTyrePresFR _
-			& sTyrePresRL & sTyrePresRR)
+			Dim mensaje As String = MensajeVolante()
+			puerto2.WriteLine(mensaje)
+			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
 		Catch ex As Exception
 			TextBox2.AppendText("Serial port writting error." & vbCrLf)
 		End Try
@@ -31,14 +50,16 @@ Partial Public Class MainForm
 
 			' Each assignment is followed by ÿÿÿ, and that includes the last one. Text fields are
 			' wrapped in quotes, while .val fields are sent bare and must hold numbers.
-			puerto3.Write("speed.txt="""   & sVelocidad   & """"  &"ÿÿÿgear.txt="""   & sMarcha   & """"  &"ÿÿÿrpm.txt="""   & sRevoluciones _
+			Dim mensaje As String = "speed.txt="""   & sVelocidad   & """"  &"ÿÿÿgear.txt="""   & sMarcha   & """"  &"ÿÿÿrpm.txt="""   & sRevoluciones _
 			                    &"""ÿÿÿrpmbar.val="       & PorcentRev  &"ÿÿÿbrakefl.txt="""   & sBrakeTempFL   & "ºC" _
 			                    &"""ÿÿÿbrakefr.txt="""   & sBrakeTempFR   & "ºC"""& "ÿÿÿbrakerl.txt="""   & sBrakeTempRL   & "ºC" _
 			                    &"""ÿÿÿbrakerr.txt="""   & sBrakeTempRR & "ºC" & """ÿÿÿsplittime.txt=""" & sSplitTimeComp & """ÿÿÿtahead.txt="""   & sSplitTimeAheadComp & """" _
 			                    &"ÿÿÿtbehind.txt="""   & sSplitTimeBehindComp & """ÿÿÿcurrenttime.txt="""   & sCurrentTime & """" _
 			                    &"ÿÿÿcurrent_s1.txt="""   & sCurrentS1 & """" _
 			                    &"ÿÿÿcurrent_s2.txt="""   & sCurrentS2 & """" _
-			                    &"ÿÿÿcurrent_s3.txt="""   & sCurrentS3 & """ÿÿÿ")
+			                    &"ÿÿÿcurrent_s3.txt="""   & sCurrentS3 & """ÿÿÿ"
+			puerto3.Write(mensaje)
+			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
 		Catch ex As Exception
 			TextBox2.AppendText("D2_LowLat: Serial port COM writting error." & vbCrLf)
 		End Try
@@ -66,7 +87,7 @@ Partial Public Class MainForm
 
 		Try
 			' Fuellevel and the temperatures are sent as raw Singles, not as preformatted strings.
-			puerto3.Write("fuel.txt="""   & Fuellevel   & """"  &"ÿÿÿfuelpit.txt="""   & FuelPit   & """" _
+			Dim mensaje As String = "fuel.txt="""   & Fuellevel   & """"  &"ÿÿÿfuelpit.txt="""   & FuelPit   & """" _
 			&"ÿÿÿpit.val="   & Pitled   _
 			&"ÿÿÿtfltemp.txt="""   & sTyreTempFL   & "ºC"""& "ÿÿÿtfrtemp.txt="""   & sTyreTempFR   & "ºC"""& "ÿÿÿtbltemp.txt=""" _
 			  & sTyreTempRL & "ºC" & """ÿÿÿtbrtemp.txt=""" & sTyreTempRR   & "ºC"""& "ÿÿÿwater.txt=""" & WaterTempCelsius & "ºC"  & """ÿÿÿoil.txt=""" & OilTempCelsius  & "ºC""" _
@@ -91,7 +112,9 @@ Partial Public Class MainForm
 			& "ÿÿÿtimeleft.txt="""   & sTimeRemaining   & """" _
 			 & "ÿÿÿfastest_s1.txt="""   & sFastestS1   & """" _
 			 & "ÿÿÿfastest_s2.txt="""   & sFastestS2   & """" _
-			 & "ÿÿÿfastest_s3.txt="""   & sFastestS3   & """ÿÿÿ")
+			 & "ÿÿÿfastest_s3.txt="""   & sFastestS3   & """ÿÿÿ"
+			puerto3.Write(mensaje)
+			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
 
 
 		Catch ex As Exception
@@ -106,6 +129,21 @@ Partial Public Class MainForm
 			puerto3.Write("speed.txt="""   & TbTestSpeed.Text   & """"  &"ÿÿÿgear.txt="""   & TbTestGear.Text   & """"  &"ÿÿÿrpm.txt="""   & TbTestRPM.Text   & """ÿÿÿ")
 			' The log shows exactly the text that was written to the port.
 			TextLog.AppendText("speed.txt="""   & TbTestSpeed.Text   & """"  &"ÿÿÿgear.txt="""   & TbTestGear.Text   & """"  &"ÿÿÿrpm.txt="""   & TbTestRPM.Text   & """ÿÿÿ"& vbCrLf)
+		Catch ex As Exception
+			TextBox2.AppendText("Serial port COM writting error." & vbCrLf)
+		End Try
+	End Sub
+
+	''' <summary>
+	''' Sends the test boxes' values, the start of the timed message, to the D1 and the T1 ports
+	''' that are open, and logs what was sent.
+	''' </summary>
+	Sub BtTestClick(sender As Object, e As EventArgs)
+		Try
+			Dim mensaje As String = "i" & TbTestSpeed.Text & TbTestGear.Text & TbTestRPM.Text & TbTestMaxRPM.Text
+			If puerto.IsOpen Then puerto.WriteLine(mensaje)
+			If puerto2.IsOpen Then puerto2.WriteLine(mensaje)
+			TextLog.AppendText(mensaje & vbCrLf)
 		Catch ex As Exception
 			TextBox2.AppendText("Serial port COM writting error." & vbCrLf)
 		End Try
