@@ -4,37 +4,31 @@ Imports System.Collections.Concurrent
 Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
-	''' <summary>
-	''' The message that the wheel dashboard (D1, D3, D4) and the tachometer (T1) both get.
-	''' </summary>
-	Function MensajeVolante() As String
-		' The fields are joined with no separator, so their order and each string's length
-		' make up the message the receiver reads.
-		Return "i"& sVelocidad & sMarcha & sRevoluciones & sMaxRevoluciones & sfuellevel & sTyreTempFL & sTyreTempFR _
-		&sTyreTempRL & sTyreTempRR & sBrakeTempFL & sBrakeTempFR & sBrakeTempRL & sBrakeTempRR & sOilTempCelsius _
-		& sWaterTempCelsius & sAmbientTemp & sTrackTemp & sAeroDamage & sEngineDamage & sSuspDamageFL & sSuspDamageFR & sSuspDamageRL _
-		& sSuspDamageRR & sBrakeDamageFL & sBrakeDamageFR & sBrakeDamageRL & sBrakeDamageRR & sTyreGripFL & sTyreGripFR & sTyreGripRL _
-		& sTyreGripRR & sBestLapTime & sSplitTime & sSplitTimeAhead & sSplitTimeBehind & sFuelLastLap & sFuelForLaps & sTyrePresFL & sTyrePresFR _
-		& sTyrePresRL & sTyrePresRR
-	End Function
-
 	Sub TimerCOM_D1Tick(sender As Object, e As EventArgs)
-		Try
-			Dim mensaje As String = MensajeVolante()
-			puerto.WriteLine(mensaje)
-			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
-		Catch ex As Exception
-			TextBox2.AppendText("D1: Serial port writting error." & vbCrLf)
-		End Try
+		EnviarVolante(puerto, "D1: Serial port writting error.")
 	End Sub
 
 	Sub TimerCOM_T1Tick(sender As Object, e As EventArgs)
+		EnviarVolante(puerto2, "Serial port writting error.")
+	End Sub
+
+	''' <summary>
+	''' Sends the message that the wheel dashboard (D1, D3, D4) and the tachometer (T1) both get.
+	''' </summary>
+	Sub EnviarVolante(destino As System.IO.Ports.SerialPort, mensajeError As String)
 		Try
-			Dim mensaje As String = MensajeVolante()
-			puerto2.WriteLine(mensaje)
+			' The fields are joined with no separator, so their order and each string's length
+			' make up the message the receiver reads.
+			Dim mensaje As String = "i"& sVelocidad & sMarcha & sRevoluciones & sMaxRevoluciones & sfuellevel & sTyreTempFL & sTyreTempFR _
+			&sTyreTempRL & sTyreTempRR & sBrakeTempFL & sBrakeTempFR & sBrakeTempRL & sBrakeTempRR & sOilTempCelsius _
+			& sWaterTempCelsius & sAmbientTemp & sTrackTemp & sAeroDamage & sEngineDamage & sSuspDamageFL & sSuspDamageFR & sSuspDamageRL _
+			& sSuspDamageRR & sBrakeDamageFL & sBrakeDamageFR & sBrakeDamageRL & sBrakeDamageRR & sTyreGripFL & sTyreGripFR & sTyreGripRL _
+			& sTyreGripRR & sBestLapTime & sSplitTime & sSplitTimeAhead & sSplitTimeBehind & sFuelLastLap & sFuelForLaps & sTyrePresFL & sTyrePresFR _
+			& sTyrePresRL & sTyrePresRR
+			destino.WriteLine(mensaje)
 			If LogApp Then TextBox2.AppendText(mensaje & vbCrLf)
 		Catch ex As Exception
-			TextBox2.AppendText("Serial port writting error." & vbCrLf)
+			TextBox2.AppendText(mensajeError & vbCrLf)
 		End Try
 	End Sub
 

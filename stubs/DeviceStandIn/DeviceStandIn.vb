@@ -139,6 +139,7 @@ Public Class DeviceStandIn
 	End Sub
 
 	Public Shared Sub Main(args As String())
+		Console.OutputEncoding = New UTF8Encoding(False)
 		Using dispositivo As New DeviceStandIn(args(0), args(1))
 			Dim parar As New ManualResetEvent(False)
 			AddHandler Console.CancelKeyPress, Sub(s, e)
