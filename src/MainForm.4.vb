@@ -197,35 +197,11 @@ Partial Public Class MainForm
         Catch ex As FileNotFoundException
             ' This Catch must stay above the generic one, or the missing-mapping case would get
             ' the generic message. Both branches do the same teardown.
-            textBox2.AppendText("rFactor 2 Scoring: memory mapped file does not exist." & vbNewLine)
-            label2.Text = "Disconnected from game"
-            StatusGame.BackColor = Color.Red
-            ' All data and COM timers are stopped, so no further reads happen until something
-            ' enables them again.
-            Timer_rFactor2.Enabled = False
-            Timer_rFactor2_SC.Enabled = False
-            Timer_ConvertData.Enabled = False
-            TimerCOM_D1.Enabled = False
-            TimerCOM_D2.Enabled = False
-            TimerCOM_D2LOW.Enabled = False
-            TimerCOM_T1.Enabled = False
-            ' The auto-mode timer is enabled only when checkAuto is ticked. Otherwise, after a
-            ' failure, every timer shown here stays stopped.
-            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+            DesconectarRFactor2("rFactor 2 Scoring: memory mapped file does not exist.")
         Catch ex As Exception
             ' Any other failure counts as a disconnect, for example a bad read offset or a NaN
             ' time.
-            textBox2.AppendText("rFactor 2 Scoring: memory mapped file exception." & vbNewLine)
-            label2.Text = "Disconnected from game"
-            StatusGame.BackColor = Color.Red
-            Timer_rFactor2.Enabled = False
-            Timer_rFactor2_SC.Enabled = False
-            Timer_ConvertData.Enabled = False
-            TimerCOM_D1.Enabled = False
-            TimerCOM_D2.Enabled = False
-            TimerCOM_D2LOW.Enabled = False
-            TimerCOM_T1.Enabled = False
-            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+            DesconectarRFactor2("rFactor 2 Scoring: memory mapped file exception.")
         End Try
     End Function
 
@@ -301,29 +277,30 @@ Partial Public Class MainForm
                 StatusGame.BackColor = Color.Green
             End Using
         Catch ex As FileNotFoundException
-            textBox2.AppendText("rFactor 2 Telemetry: memory mapped file does not exist." & vbNewLine)
-            label2.Text = "Disconnected from game"
-            StatusGame.BackColor = Color.Red
-            Timer_rFactor2.Enabled = False
-            Timer_rFactor2_SC.Enabled = False
-            Timer_ConvertData.Enabled = False
-            TimerCOM_D1.Enabled = False
-            TimerCOM_D2.Enabled = False
-            TimerCOM_D2LOW.Enabled = False
-            TimerCOM_T1.Enabled = False
-            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+            DesconectarRFactor2("rFactor 2 Telemetry: memory mapped file does not exist.")
         Catch ex As Exception
-            textBox2.AppendText("rFactor 2 Telemetry: memory mapped file exception." & vbNewLine)
-            label2.Text = "Disconnected from game"
-            StatusGame.BackColor = Color.Red
-            Timer_rFactor2.Enabled = False
-            Timer_rFactor2_SC.Enabled = False
-            Timer_ConvertData.Enabled = False
-            TimerCOM_D1.Enabled = False
-            TimerCOM_D2.Enabled = False
-            TimerCOM_D2LOW.Enabled = False
-            TimerCOM_T1.Enabled = False
-            If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+            DesconectarRFactor2("rFactor 2 Telemetry: memory mapped file exception.")
         End Try
     End Function
+
+    ''' <summary>
+    ''' The teardown of both rFactor 2 readers' error handlers: the message goes to the log.
+    ''' </summary>
+    Sub DesconectarRFactor2(mensaje As String)
+        textBox2.AppendText(mensaje & vbNewLine)
+        label2.Text = "Disconnected from game"
+        StatusGame.BackColor = Color.Red
+        ' All data and COM timers are stopped, so no further reads happen until something
+        ' enables them again.
+        Timer_rFactor2.Enabled = False
+        Timer_rFactor2_SC.Enabled = False
+        Timer_ConvertData.Enabled = False
+        TimerCOM_D1.Enabled = False
+        TimerCOM_D2.Enabled = False
+        TimerCOM_D2LOW.Enabled = False
+        TimerCOM_T1.Enabled = False
+        ' The auto-mode timer is enabled only when checkAuto is ticked. Otherwise, after a
+        ' failure, every timer shown here stays stopped.
+        If checkAuto.Checked Then Timer_AutoMode.Enabled = True
+    End Sub
 End Class
