@@ -6,8 +6,7 @@ Partial Public Class MainForm
 
 Sub CmdconClick(sender As Object, e As EventArgs)
 	Dim iws As String
-	iws = cmbsel.SelectedItem.ToString
-	' SelectedItem.ToString throws NullReferenceException when nothing is selected in the list.
+	iws = CStr(cmbsel.SelectedItem)
 	' Because of the Or, a non-empty ComVolante alone also lets this block run.
 	If iws <> "" Or ComVolante <> "" Then
 		' The button caption is the connection state, so these exact texts decide whether this
@@ -52,7 +51,7 @@ End Sub
 ''' </summary>
 Sub CmdcontacoClick(sender As Object, e As EventArgs)
 	Dim iwsT As String
-	iwsT = cmbcomtaco.SelectedItem.ToString
+	iwsT = CStr(cmbcomtaco.SelectedItem)
 	If iwsT <> "" Or ComTacometro <> "" Then
 		If Me.cmdcontaco.Text = "Connect" Then
 			Me.puerto2.PortName = iwsT
@@ -90,7 +89,7 @@ End Sub
 ''' </summary>
 Sub CmdcondisClick(sender As Object, e As EventArgs)
 	Dim iwsD As String
-	iwsD = cmbcomdis.SelectedItem.ToString
+	iwsD = CStr(cmbcomdis.SelectedItem)
 	If iwsD <> "" Or ComTacometro <> "" Then
 		If Me.cmdcondis.Text = "Connect" Then
 			Me.puerto3.PortName = iwsD

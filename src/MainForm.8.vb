@@ -25,35 +25,42 @@ Partial Public Class MainForm
 
 	''' <summary>
 	''' Starts the readers of the game named as in listGames, the conversion and the timers of the
-	''' devices whose ports are open. The UDP games get a listener on their port from ports.ini.
+	''' devices whose ports are open. The UDP games get a listener on their port from ports.ini;
+	''' a port that another program holds takes the readers' teardown.
 	''' </summary>
 	Sub IniciarJuego(juego As String)
 		If ReceptorUDP IsNot Nothing Then ReceptorUDP.Close()
 		ReceptorUDP = Nothing
-		Select Case juego
-			Case "Assetto Corsa"
-				Timer_AC_Phys.Enabled = True
-				Timer_AC_Sta.Enabled = True
-				Timer_AC_Grap.Enabled = True
-			Case "Project Cars"
-				Timer_PCARS.Enabled = True
-			Case "Project Cars 2"
-				Timer_PCARS2.Enabled = True
-			Case "rFactor 2"
-				Timer_rFactor2.Enabled = True
-				Timer_rFactor2_SC.Enabled = True
-			Case "iRacing"
-				Timer_iRacing.Enabled = True
-			Case "Live For Speed"
-				ReceptorUDP = New UdpClient(PuertoLFS)
-				Timer_LFS.Enabled = True
-			Case "Dirt Rally", "F1 2012", "F1 2013"
-				ReceptorUDP = New UdpClient(PuertoCOD1)
-				Timer_CodemGen.Enabled = True
-			Case "F1 2016"
-				ReceptorUDP = New UdpClient(PuertoCOD2)
-				Timer_F12016.Enabled = True
-		End Select
+		Try
+			Select Case juego
+				Case "Assetto Corsa"
+					Timer_AC_Phys.Enabled = True
+					Timer_AC_Sta.Enabled = True
+					Timer_AC_Grap.Enabled = True
+				Case "Project Cars"
+					Timer_PCARS.Enabled = True
+				Case "Project Cars 2"
+					Timer_PCARS2.Enabled = True
+				Case "rFactor 2"
+					Timer_rFactor2.Enabled = True
+					Timer_rFactor2_SC.Enabled = True
+				Case "iRacing"
+					Timer_iRacing.Enabled = True
+				Case "Live For Speed"
+					ReceptorUDP = New UdpClient(PuertoLFS)
+					Timer_LFS.Enabled = True
+				Case "Dirt Rally", "F1 2012", "F1 2013"
+					ReceptorUDP = New UdpClient(PuertoCOD1)
+					Timer_CodemGen.Enabled = True
+				Case "F1 2016"
+					ReceptorUDP = New UdpClient(PuertoCOD2)
+					Timer_F12016.Enabled = True
+			End Select
+		Catch ex As SocketException
+			textBox2.AppendText(juego & ": UDP socket exception." & vbNewLine)
+			DetenerJuego()
+			Exit Sub
+		End Try
 		Timer_ConvertData.Enabled = True
 		If puerto.IsOpen Then TimerCOM_D1.Enabled = True
 		If puerto2.IsOpen Then TimerCOM_T1.Enabled = True

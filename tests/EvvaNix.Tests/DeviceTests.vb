@@ -58,6 +58,15 @@ Public Class DeviceTests
 	End Sub
 
 	<Fact>
+	Public Sub ConnectWithNoPortChosenDoesNothing()
+		Using f As New MainForm()
+			Pulsar(f, "cmdcontaco")
+			Assert.Equal("Not found", Campo(Of Label)(f, "StatusTaco").Text)
+			Assert.Equal("Connect", Campo(Of Button)(f, "cmdcontaco").Text)
+		End Using
+	End Sub
+
+	<Fact>
 	Public Sub ConfigIfpFindsTheDeviceSendsSlidersAndLoadsPresets()
 		Using ifp As New DeviceStandIn("/dev/ttyUSB9", "iFP")
 			Using c As New Config_iFP()

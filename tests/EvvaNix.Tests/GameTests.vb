@@ -1,4 +1,6 @@
 Imports System.IO.MemoryMappedFiles
+Imports System.Net
+Imports System.Net.Sockets
 Imports System.Threading
 
 Public Class GameTests
@@ -57,6 +59,21 @@ Public Class GameTests
 			Assert.Equal("Disconnected from game", Campo(Of Label)(f, "label2").Text)
 			Assert.False(Campo(Of iRSDKSharp.iRacingSDK)(f, "sdk").IsInitialized)
 			Assert.False(Campo(Of System.Windows.Forms.Timer)(f, "Timer_iRacing").Enabled)
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub AUdpPortThatAnotherProgramHoldsStopsTheGame()
+		' Mono lets two of its own sockets share a UDP port; the holder here, like another program, does not.
+		Using otro As New UdpClient()
+			otro.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, False)
+			otro.Client.Bind(New IPEndPoint(IPAddress.Any, Puerto("PuertoLFS")))
+			Using f As MainForm = Iniciar("Live For Speed")
+				Assert.Equal("Start", Campo(Of Button)(f, "buttonStart").Text)
+				Assert.Equal("Disconnected from game", Campo(Of Label)(f, "label2").Text)
+				Assert.EndsWith("Live For Speed: UDP socket exception." & vbNewLine, Campo(Of TextBox)(f, "textBox2").Text)
+				Assert.False(Campo(Of System.Windows.Forms.Timer)(f, "Timer_LFS").Enabled Or Campo(Of System.Windows.Forms.Timer)(f, "Timer_ConvertData").Enabled)
+			End Using
 		End Using
 	End Sub
 
