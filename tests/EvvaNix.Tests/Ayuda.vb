@@ -23,6 +23,11 @@ Module Ayuda
 		Next
 	End Sub
 
+	''' <summary>Whether the form's timer of that name runs.</summary>
+	Function Activo(formulario As Object, timer As String) As Boolean
+		Return Campo(Of System.Windows.Forms.Timer)(formulario, timer).Enabled
+	End Function
+
 	Sub Pulsar(formulario As Object, boton As String)
 		Lanzar(Campo(Of Button)(formulario, boton), "OnClick")
 	End Sub

@@ -43,7 +43,7 @@ Public Class GameTests
 			Disparar(f, "Timer_rFactor2")
 			Assert.Equal("Disconnected from game", Campo(Of Label)(f, "label2").Text)
 			Assert.Contains("rFactor 2 Telemetry: memory mapped file does not exist.", Campo(Of TextBox)(f, "textBox2").Text)
-			Assert.False(Campo(Of System.Windows.Forms.Timer)(f, "Timer_rFactor2_SC").Enabled)
+			Assert.False(Activo(f, "Timer_rFactor2_SC"))
 		End Using
 	End Sub
 
@@ -58,7 +58,7 @@ Public Class GameTests
 			Disparar(f, "Timer_iRacing")
 			Assert.Equal("Disconnected from game", Campo(Of Label)(f, "label2").Text)
 			Assert.False(Campo(Of iRSDKSharp.iRacingSDK)(f, "sdk").IsInitialized)
-			Assert.False(Campo(Of System.Windows.Forms.Timer)(f, "Timer_iRacing").Enabled)
+			Assert.False(Activo(f, "Timer_iRacing"))
 		End Using
 	End Sub
 
@@ -72,7 +72,7 @@ Public Class GameTests
 				Assert.Equal("Start", Campo(Of Button)(f, "buttonStart").Text)
 				Assert.Equal("Disconnected from game", Campo(Of Label)(f, "label2").Text)
 				Assert.EndsWith("Live For Speed: UDP socket exception." & vbNewLine, Campo(Of TextBox)(f, "textBox2").Text)
-				Assert.False(Campo(Of System.Windows.Forms.Timer)(f, "Timer_LFS").Enabled Or Campo(Of System.Windows.Forms.Timer)(f, "Timer_ConvertData").Enabled)
+				Assert.False(Activo(f, "Timer_LFS") Or Activo(f, "Timer_ConvertData"))
 			End Using
 		End Using
 	End Sub

@@ -3,10 +3,6 @@ Imports System.IO
 
 Public Class MainFormTests
 
-	Private Shared Function Activo(f As MainForm, timer As String) As Boolean
-		Return Campo(Of System.Windows.Forms.Timer)(f, timer).Enabled
-	End Function
-
 	<Fact>
 	Public Sub StartWithoutDevicesAsksForOneAndWaitsInAutomaticMode()
 		Using f As New MainForm()
