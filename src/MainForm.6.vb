@@ -90,7 +90,7 @@ End Sub
 Sub CmdcondisClick(sender As Object, e As EventArgs)
 	Dim iwsD As String
 	iwsD = CStr(cmbcomdis.SelectedItem)
-	If iwsD <> "" Or ComTacometro <> "" Then
+	If iwsD <> "" Or ComTFT <> "" Then
 		If Me.cmdcondis.Text = "Connect" Then
 			Me.puerto3.PortName = iwsD
 			Me.puerto3.Open

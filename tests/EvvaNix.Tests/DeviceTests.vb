@@ -63,6 +63,11 @@ Public Class DeviceTests
 			Pulsar(f, "cmdcontaco")
 			Assert.Equal("Not found", Campo(Of Label)(f, "StatusTaco").Text)
 			Assert.Equal("Connect", Campo(Of Button)(f, "cmdcontaco").Text)
+			' A found T1 does not let the D2 panel connect with nothing chosen.
+			f.ComTacometro = "COM3"
+			Pulsar(f, "cmdcondis")
+			Assert.Equal("Not found", Campo(Of Label)(f, "StatusTFT").Text)
+			Assert.Equal("Connect", Campo(Of Button)(f, "cmdcondis").Text)
 		End Using
 	End Sub
 
