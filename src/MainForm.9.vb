@@ -61,21 +61,22 @@ Partial Public Class MainForm
 	''' neutral and 10 or below 0 for reverse.
 	''' </summary>
 	Sub Timer4Tick(sender As Object, e As EventArgs)
-		LeerCodemasters("Codemasters", 10)
+		LeerCodemasters("Codemasters", 10, False)
 	End Sub
 
 	''' <summary>
 	''' F1 2016 sends the engine rate in rpm and gear 0 for reverse, 1 for neutral, 2 for first.
 	''' </summary>
 	Sub Timer11Tick(sender As Object, e As EventArgs)
-		LeerCodemasters("F1 2016", 1)
+		LeerCodemasters("F1 2016", 1, True)
 	End Sub
 
 	''' <summary>
 	''' Reads the block of floats that the Codemasters games send, float i at byte 4 * i. Rpm and
-	''' max rpm are multiplied by escalaRpm.
+	''' max rpm are multiplied by escalaRpm; reversaEnCero tells the gears sent as MarchaDesdeReversa
+	''' reads them.
 	''' </summary>
-	Sub LeerCodemasters(juego As String, escalaRpm As Integer)
+	Sub LeerCodemasters(juego As String, escalaRpm As Integer, reversaEnCero As Boolean)
 		Try
 			Dim datos As Byte() = LeerUltimoDatagrama()
 			If datos Is Nothing Then Exit Sub
@@ -84,7 +85,7 @@ Partial Public Class MainForm
 			sCurrentTime = ts.Minutes.ToString().PadLeft(2, "0") & ":" & ts.Seconds.ToString().PadLeft(2, "0") & "." & ts.Milliseconds.ToString().PadLeft(3, "0")
 			velocidad = CInt(BitConverter.ToSingle(datos, 7 * 4) * 3600 / 1000)
 			marcha = CInt(BitConverter.ToSingle(datos, 33 * 4))
-			If escalaRpm = 1 Then
+			If reversaEnCero Then
 				sMarcha = MarchaDesdeReversa(marcha)
 			Else
 				sMarcha = marcha.ToString
