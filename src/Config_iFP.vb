@@ -42,20 +42,20 @@ Public Partial Class Config_iFP
   ''' <summary>
   ''' Live change of one channel: "CRR" is right rear, and the last letter is the channel. The
   ''' value goes unpadded, 0 to 100, for example CRRR42. The text box shows the value through
-  ''' implicit Integer to String conversion.
+  ''' implicit Integer to String conversion. Nothing is sent while the port is not open.
   ''' </summary>
   Public Sub TrackBar1Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CRRR" & Me.trackBar1.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CRRR" & Me.trackBar1.Value)
     Me.ValRightRear_R.Text = Me.trackBar1.Value
   End Sub
 
   Public Sub TrackBar2Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CRRG" & Me.trackBar2.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CRRG" & Me.trackBar2.Value)
     Me.ValRightRear_G.Text = Me.trackBar2.Value
   End Sub
 
   Public Sub TrackBar3Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CRRB" & Me.trackBar3.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CRRB" & Me.trackBar3.Value)
     Me.ValRightRear_B.Text = Me.trackBar3.Value
   End Sub
 
@@ -63,17 +63,17 @@ Public Partial Class Config_iFP
   ''' The same live command for the left rear, with prefix "CLR", driven by sliders 4 to 6.
   ''' </summary>
   Public Sub TrackBar4Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CLRR" & Me.trackBar4.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CLRR" & Me.trackBar4.Value)
     Me.ValLeftRear_R.Text = Me.trackBar4.Value
   End Sub
 
   Public Sub TrackBar5Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CLRG" & Me.trackBar5.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CLRG" & Me.trackBar5.Value)
     Me.ValLeftRear_G.Text = Me.trackBar5.Value
   End Sub
 
   Public Sub TrackBar6Scroll(sender As Object, e As EventArgs)
-    Me.puerto.WriteLine("CLRB" & Me.trackBar6.Value)
+    If Me.puerto.IsOpen Then Me.puerto.WriteLine("CLRB" & Me.trackBar6.Value)
     Me.ValLeftRear_B.Text = Me.trackBar6.Value
   End Sub
 

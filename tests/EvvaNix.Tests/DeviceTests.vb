@@ -75,11 +75,16 @@ Public Class DeviceTests
 	Public Sub ConfigIfpFindsTheDeviceSendsSlidersAndLoadsPresets()
 		Using ifp As New DeviceStandIn("/dev/ttyUSB9", "iFP")
 			Using c As New Config_iFP()
+				' A slider moved before the device is found only shows its value.
+				Dim barras As TrackBar() = Array.ConvertAll({"trackBar1", "trackBar2", "trackBar3"}, Function(n) Campo(Of TrackBar)(c, n))
+				barras(0).Value = 7
+				Lanzar(barras(0), "OnScroll")
+				Assert.Equal("7", Campo(Of TextBox)(c, "ValRightRear_R").Text)
+
 				Disparar(c, "timer_SearchCOM")
 				Assert.Equal("/dev/ttyUSB9", c.ComVolante)
 				Assert.Equal(1, c.iFPConectado)
 
-				Dim barras As TrackBar() = Array.ConvertAll({"trackBar1", "trackBar2", "trackBar3"}, Function(n) Campo(Of TrackBar)(c, n))
 				barras(0).Value = 42
 				Lanzar(barras(0), "OnScroll")
 				Assert.NotNull(Esperar(ifp, "CRRR42"))
