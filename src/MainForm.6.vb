@@ -210,7 +210,8 @@ Sub Timer9Tick(sender As Object, e As EventArgs)
 		
         SplitTime               		= sdk.GetData("LapDeltaToSessionLastlLap")
     	' The sign is kept in SplitTimeNeg so that only the absolute value goes through TimeSpan
-    	' formatting.
+    	' formatting. It is cleared first, so a negative split does not mark the later ones.
+    	SplitTimeNeg = false
     	If SplitTime < 0 Then 'if negative it will get the positive value and activate the  check
     		SplitTime = Math.Abs(SplitTime)
     		SplitTimeNeg = true

@@ -62,6 +62,26 @@ Public Class GameTests
 		End Using
 	End Sub
 
+	' Publishes the text that stubs/iRSDKSharp reads: the sim runs, with this split and a redline.
+	Private Shared Sub PublicarIRacing(mapa As MemoryMappedFile, delta As String)
+		Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes("running=1" & vbLf & "LapDeltaToSessionLastlLap=" & delta & vbLf & "---" & vbLf & "DriverInfo:" & vbLf & " DriverCarRedLine: 8000.000" & vbLf & ChrW(0))
+		Using vista As MemoryMappedViewAccessor = mapa.CreateViewAccessor()
+			vista.WriteArray(0, bytes, 0, bytes.Length)
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub IRacingSplitTakesEachTicksSign()
+		Using f As MainForm = Iniciar("iRacing"), mapa As MemoryMappedFile = MemoryMappedFile.CreateOrOpen(iRSDKSharp.iRacingSDK.NombreMapa, 4096)
+			PublicarIRacing(mapa, "-1.5")
+			Disparar(f, "Timer_iRacing", "Timer_iRacing")
+			Assert.Equal("-001500", f.sSplitTime)
+			PublicarIRacing(mapa, "2.5")
+			Disparar(f, "Timer_iRacing")
+			Assert.Equal("0002500", f.sSplitTime)
+		End Using
+	End Sub
+
 	<Fact>
 	Public Sub AUdpPortThatAnotherProgramHoldsStopsTheGame()
 		' Mono lets two of its own sockets share a UDP port; the holder here, like another program, does not.
