@@ -435,9 +435,10 @@ Partial Public Class MainForm
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(140, 4)
 					Dim byteArraySplit2(3) As Byte
 					mmvaConfig1.ReadArray(Of Byte)(0, byteArraySplit2, 0, byteArraySplit2.Length)
-					SplitTimeAhead = BitConverter.ToSingle(byteArraySplit2, 0)
+					' Offset 140 holds the current lap time as whole milliseconds, as read above.
+					SplitTimeAhead = BitConverter.ToInt32(byteArraySplit2, 0)
 					If (SplitTimeAhead = -1) Then SplitTimeAhead = 0
-					Dim t As TimeSpan = TimeSpan.FromSeconds(CDbl(SplitTimeAhead))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(SplitTimeAhead))
 					sSplitTimeAhead = t.Minutes.ToString().PadLeft(2,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
 				End Using
 				

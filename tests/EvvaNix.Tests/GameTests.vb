@@ -98,14 +98,16 @@ Public Class GameTests
 	End Sub
 
 	<Fact>
-	Public Sub AssettoCorsaShowsNoBestLapAsZero()
+	Public Sub AssettoCorsaReadsTheLapTimesAndShowsNoBestLapAsZero()
 		Using f As New MainForm(), j As New GameStandIn("Assetto Corsa", 72, 3, 6500, 8000, 45, 90)
 			j.Publicar()
 			Using mapa As MemoryMappedFile = MemoryMappedFile.OpenExisting("acpmf_graphics"), vista As MemoryMappedViewAccessor = mapa.CreateViewAccessor()
+				vista.Write(140, 83456)
 				vista.Write(148, -1)
 			End Using
 			Disparar(f, "Timer_AC_Grap")
 			Assert.Equal("00:00.000", f.sBestLapTimeComp)
+			Assert.Equal({"01:23.456", "0123456"}, {f.sCurrentTime, f.sSplitTimeAhead})
 		End Using
 	End Sub
 
