@@ -197,9 +197,9 @@ Sub Timer9Tick(sender As Object, e As EventArgs)
 	        End If
         End If
         revoluciones            		= sdk.GetData("RPM")
-        ' The redline comes from the session YAML. The dot is swapped for a comma before CInt,
-        ' which matches a culture whose decimal separator is a comma.
-        maxrevoluciones         		= CInt(Replace (iRSDKSharp.YamlParser.Parse(sdk.GetSessionInfo(), "DriverInfo:DriverCarRedLine:"), ".",","))
+        ' The redline comes from the session YAML, whose decimal separator is a dot; Val reads it
+        ' so in any culture.
+        maxrevoluciones         		= CInt(Val(iRSDKSharp.YamlParser.Parse(sdk.GetSessionInfo(), "DriverInfo:DriverCarRedLine:")))
         AmbientTemp     				= sdk.GetData("AirTemp")
         BestLapTime 					= sdk.GetData("LapBestLapTime")
         

@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.IO.MemoryMappedFiles
 Imports System.Net
 Imports System.Net.Sockets
@@ -71,14 +72,21 @@ Public Class GameTests
 	End Sub
 
 	<Fact>
-	Public Sub IRacingSplitTakesEachTicksSign()
+	Public Sub IRacingSplitTakesEachTicksSignAndTheRedlineReadsInADotCulture()
+		Dim cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
 		Using f As MainForm = Iniciar("iRacing"), mapa As MemoryMappedFile = MemoryMappedFile.CreateOrOpen(iRSDKSharp.iRacingSDK.NombreMapa, 4096)
 			PublicarIRacing(mapa, "-1.5")
 			Disparar(f, "Timer_iRacing", "Timer_iRacing")
 			Assert.Equal("-001500", f.sSplitTime)
 			PublicarIRacing(mapa, "2.5")
-			Disparar(f, "Timer_iRacing")
+			Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+			Try
+				Disparar(f, "Timer_iRacing")
+			Finally
+				Thread.CurrentThread.CurrentCulture = cultura
+			End Try
 			Assert.Equal("0002500", f.sSplitTime)
+			Assert.Equal(8000.0F, f.maxrevoluciones)
 		End Using
 	End Sub
 
