@@ -269,7 +269,7 @@ Partial Class MainForm
 		Me.textBox2.Location = New System.Drawing.Point(279, 32)
 		Me.textBox2.Multiline = True
 		Me.textBox2.Name = "textBox2"
-		Me.textBox2.Size = New System.Drawing.Size(295, 429)
+		Me.textBox2.Size = New System.Drawing.Size(295, 323)
 		Me.textBox2.TabIndex = 20
 		Me.textBox2.Text = "Application log" & vbCrLf
 		'
