@@ -171,8 +171,8 @@ Public Partial Class Config_iFP
 
   Private Sub Config_iFP_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
     MessageBox.Show("You need to restart EvvaNix.")
-    ' Sets all six rear channels to 0 before the port is released, so the LEDs do not stay lit
-    ' at the last slider levels.
+    ' Sets all six rear channels to 0, and lets them go out, before the port is released, so the
+    ' LEDs do not stay lit at the last slider levels.
     If Me.puerto.IsOpen = True Then
       Me.puerto.WriteLine("CRRR0")
       Me.puerto.WriteLine("CRRG0")
@@ -180,7 +180,7 @@ Public Partial Class Config_iFP
       Me.puerto.WriteLine("CLRR0")
       Me.puerto.WriteLine("CLRG0")
       Me.puerto.WriteLine("CLRB0")
-      Me.puerto.DiscardOutBuffer()
+      Me.puerto.BaseStream.Flush()
       Me.puerto.DiscardInBuffer()
       Me.puerto.Close()
     End If
