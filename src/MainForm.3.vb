@@ -507,6 +507,7 @@ Partial Public Class MainForm
             ' the status showing disconnected.
             label2.Text = "Connected to game"
             StatusGame.BackColor = Color.Green
+            Return True
 
         Catch ex As System.IO.FileNotFoundException
             textBox2.AppendText("Project Cars: memory mapped file does not exist." + vbCrLf)

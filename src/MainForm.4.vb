@@ -193,6 +193,7 @@ Partial Public Class MainForm
                 ' This is reached only after every read above succeeded.
                 label2.Text = "Connected to game"
                 StatusGame.BackColor = Color.Green
+                Return True
             End Using
         Catch ex As FileNotFoundException
             ' This Catch must stay above the generic one, or the missing-mapping case would get
@@ -275,6 +276,7 @@ Partial Public Class MainForm
 
                 label2.Text = "Connected to game"
                 StatusGame.BackColor = Color.Green
+                Return True
             End Using
         Catch ex As FileNotFoundException
             DesconectarRFactor2("rFactor 2 Telemetry: memory mapped file does not exist.")

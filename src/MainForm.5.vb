@@ -230,6 +230,7 @@ Partial Public Class MainForm
 				
 				label2.Text = "Connected to game"
 				StatusGame.BackColor = Color.Green
+				Return True
 			End Using
 			
 		Catch ex As FileNotFoundException
@@ -284,6 +285,7 @@ Partial Public Class MainForm
 				
 				label2.Text = "Connected to game"
 				StatusGame.BackColor = Color.Green
+				Return True
 			End Using
 			
 		Catch ex As FileNotFoundException
@@ -453,6 +455,7 @@ Partial Public Class MainForm
 				
 				label2.Text = "Connected to game"
 				StatusGame.BackColor = Color.Green
+				Return True
 			End Using
 			
 		Catch ex As FileNotFoundException
