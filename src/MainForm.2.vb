@@ -185,11 +185,14 @@ Partial Public Class MainForm
             puerto.DiscardOutBuffer()
             puerto.DiscardInBuffer()
 
-            StatusWheel.BackColor = Color.Green
-            StatusWheel.Text = "Connected"
-            cmbsel.Enabled = False
-            cmdcon.Text = "Disconnect"
-            cmbsel.Text = ComVolante
+            ' A port that failed to open, under On Error Resume Next, is not shown as connected.
+            If puerto.IsOpen Then
+                StatusWheel.BackColor = Color.Green
+                StatusWheel.Text = "Connected"
+                cmbsel.Enabled = False
+                cmdcon.Text = "Disconnect"
+                cmbsel.Text = ComVolante
+            End If
 
         End If
 
@@ -200,22 +203,26 @@ Partial Public Class MainForm
             puerto2.DiscardOutBuffer()
             puerto2.DiscardInBuffer()
 
-            StatusTaco.BackColor = Color.Green
-            StatusTaco.Text = "Connected"
-            cmbcomtaco.Enabled = False
-            cmdcontaco.Text = "Disconnect"
-            cmbcomtaco.Text = ComTacometro
+            If puerto2.IsOpen Then
+                StatusTaco.BackColor = Color.Green
+                StatusTaco.Text = "Connected"
+                cmbcomtaco.Enabled = False
+                cmdcontaco.Text = "Disconnect"
+                cmbcomtaco.Text = ComTacometro
+            End If
         End If
 
         If Not ComTFT = "" Then
             puerto3.PortName = ComTFT
             puerto3.Open()
             puerto3.Write("bkcmd=0ÿÿÿ")
-            StatusTFT.BackColor = Color.Green
-            StatusTFT.Text = "Connected"
-            cmbcomdis.Enabled = False
-            cmdcondis.Text = "Disconnect"
-            cmbcomdis.Text = ComTFT
+            If puerto3.IsOpen Then
+                StatusTFT.BackColor = Color.Green
+                StatusTFT.Text = "Connected"
+                cmbcomdis.Enabled = False
+                cmdcondis.Text = "Disconnect"
+                cmbcomdis.Text = ComTFT
+            End If
         End If
 
 
