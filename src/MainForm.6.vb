@@ -514,11 +514,12 @@ Sub Timer2Tick(sender As Object, e As EventArgs)
 	If FuelForLaps >= 100 Then
 		sFuelForLaps = "-Err"
 	End If
-	' Both replacements keep the fuel-laps field at four characters.
-	If sFuelForLaps = "Infinito" Then
+	' No fuel used on the last lap gives Infinity (NaN with an empty tank); both are sent as "0000",
+	' which keeps the fuel-laps field at four characters.
+	If Single.IsInfinity(FuelForLaps) Then
 		sFuelForLaps = "0000"
 	End If
-	If sFuelForLaps = "NeuN" Then
+	If Single.IsNaN(FuelForLaps) Then
 		sFuelForLaps = "0000"
 	End If
 	sfuelcapacity = fuelcapacity.ToString
