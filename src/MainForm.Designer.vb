@@ -184,11 +184,11 @@ Partial Class MainForm
 		'
 		'Timer_PCARS
 		'
-		AddHandler Me.Timer_PCARS.Tick, AddressOf Me.Timer1Tick
+		AddHandler Me.Timer_PCARS.Tick, AddressOf Me.Timer_PCARSTick
 		'
 		'Timer_ConvertData
 		'
-		AddHandler Me.Timer_ConvertData.Tick, AddressOf Me.Timer2Tick
+		AddHandler Me.Timer_ConvertData.Tick, AddressOf Me.Timer_ConvertDataTick
 		'
 		'panel1
 		'
@@ -262,7 +262,7 @@ Partial Class MainForm
 		'
 		'Timer_LFS
 		'
-		AddHandler Me.Timer_LFS.Tick, AddressOf Me.Timer3Tick
+		AddHandler Me.Timer_LFS.Tick, AddressOf Me.Timer_LFSTick
 		'
 		'textBox2
 		'
@@ -295,7 +295,7 @@ Partial Class MainForm
 		'
 		'Timer_CodemGen
 		'
-		AddHandler Me.Timer_CodemGen.Tick, AddressOf Me.Timer4Tick
+		AddHandler Me.Timer_CodemGen.Tick, AddressOf Me.Timer_CodemGenTick
 		'
 		'listGames
 		'
@@ -322,15 +322,15 @@ Partial Class MainForm
 		'
 		'Timer_AC_Phys
 		'
-		AddHandler Me.Timer_AC_Phys.Tick, AddressOf Me.Timer5Tick
+		AddHandler Me.Timer_AC_Phys.Tick, AddressOf Me.Timer_AC_PhysTick
 		'
 		'Timer_AC_Sta
 		'
-		AddHandler Me.Timer_AC_Sta.Tick, AddressOf Me.Timer6Tick
+		AddHandler Me.Timer_AC_Sta.Tick, AddressOf Me.Timer_AC_StaTick
 		'
 		'Timer_AC_Grap
 		'
-		AddHandler Me.Timer_AC_Grap.Tick, AddressOf Me.Timer7Tick
+		AddHandler Me.Timer_AC_Grap.Tick, AddressOf Me.Timer_AC_GrapTick
 		'
 		'checkFullLog
 		'
@@ -371,19 +371,19 @@ Partial Class MainForm
 		'Timer_AutoMode
 		'
 		Me.Timer_AutoMode.Interval = 5000
-		AddHandler Me.Timer_AutoMode.Tick, AddressOf Me.Timer8Tick
+		AddHandler Me.Timer_AutoMode.Tick, AddressOf Me.Timer_AutoModeTick
 		'
 		'Timer_iRacing
 		'
-		AddHandler Me.Timer_iRacing.Tick, AddressOf Me.Timer9Tick
+		AddHandler Me.Timer_iRacing.Tick, AddressOf Me.Timer_iRacingTick
 		'
 		'Timer_PCARS2
 		'
-		AddHandler Me.Timer_PCARS2.Tick, AddressOf Me.Timer10Tick
+		AddHandler Me.Timer_PCARS2.Tick, AddressOf Me.Timer_PCARS2Tick
 		'
 		'Timer_F12016
 		'
-		AddHandler Me.Timer_F12016.Tick, AddressOf Me.Timer11Tick
+		AddHandler Me.Timer_F12016.Tick, AddressOf Me.Timer_F12016Tick
 		'
 		'puerto2
 		'

@@ -106,7 +106,7 @@ Partial Public Class MainForm
 	''' Automatic mode: the first game in ProcesosJuegos with a running process is chosen and
 	''' started, and the search stops until a reader's error handler turns it back on.
 	''' </summary>
-	Sub Timer8Tick(sender As Object, e As EventArgs)
+	Sub Timer_AutoModeTick(sender As Object, e As EventArgs)
 		For i As Integer = 0 To ProcesosJuegos.GetUpperBound(0)
 			If Process.GetProcessesByName(ProcesosJuegos(i, 0)).Length > 0 Then
 				Timer_AutoMode.Enabled = False

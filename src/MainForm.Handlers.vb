@@ -138,7 +138,7 @@ Private Sub MainForm_Closing(sender As Object, e As CancelEventArgs) Handles Me.
 	Me.puerto3.Close
 End Sub
 
-Sub Timer1Tick(sender As Object, e As EventArgs)
+Sub Timer_PCARSTick(sender As Object, e As EventArgs)
 	ReadMemoryMappedFilePCars("$pcars$")
 End Sub
 
@@ -150,15 +150,15 @@ Sub Timer_rFactor2_SCTick(sender As Object, e As EventArgs)
     ReadMemoryMappedFileRFactor2SC("$rFactor2SMMP_ScoringBuffer1$")
 End Sub
 
-Sub Timer10Tick(sender As Object, e As EventArgs)
+Sub Timer_PCARS2Tick(sender As Object, e As EventArgs)
 	ReadMemoryMappedFilePCars("$pcars2$")
 End Sub
 
 ''' <summary>
-''' This runs on each timer tick. It reads the live values into the numeric fields, and Timer2Tick
-''' later turns them into strings.
+''' This runs on each timer tick. It reads the live values into the numeric fields, and
+''' Timer_ConvertDataTick later turns them into strings.
 ''' </summary>
-Sub Timer9Tick(sender As Object, e As EventArgs)
+Sub Timer_iRacingTick(sender As Object, e As EventArgs)
     if (sdk.IsConnected()) Then
 		
 		' cogemos los valores que nos interesan
@@ -232,7 +232,7 @@ Sub Timer9Tick(sender As Object, e As EventArgs)
         TyreTempFR              		= sdk.GetData("RFtempCM")
         TyreTempRL              		= sdk.GetData("LRtempCM")
         TyreTempRR              		= sdk.GetData("RRtempCM")
-        ' CInt rounds the pressures to whole numbers before Timer2Tick formats them.
+        ' CInt rounds the pressures to whole numbers before Timer_ConvertDataTick formats them.
         TyrePresFL                              = CInt(sdk.GetData("LFpressure"))
         TyrePresFR                              = CInt(sdk.GetData("RFpressure"))
         TyrePresRL                              = CInt(sdk.GetData("LRpressure"))
@@ -275,15 +275,15 @@ Sub Timer9Tick(sender As Object, e As EventArgs)
 	End If
 End Sub
 
-Sub Timer5Tick(sender As Object, e As EventArgs)
+Sub Timer_AC_PhysTick(sender As Object, e As EventArgs)
 	ReadMemoryMappedFileAC_physics("acpmf_physics")
 End Sub
 
-Sub Timer6Tick(sender As Object, e As EventArgs)
+Sub Timer_AC_StaTick(sender As Object, e As EventArgs)
 	ReadMemoryMappedFileAC_static("acpmf_static")
 End Sub
 
-Sub Timer7Tick(sender As Object, e As EventArgs)
+Sub Timer_AC_GrapTick(sender As Object, e As EventArgs)
 	ReadMemoryMappedFileAC_graphics("acpmf_graphics")
 End Sub
 	
@@ -291,7 +291,7 @@ End Sub
 ''' This turns the raw numeric fields into fixed-width strings. A zero usually means no data and
 ''' becomes dashes of the same width.
 ''' </summary>
-Sub Timer2Tick(sender As Object, e As EventArgs)
+Sub Timer_ConvertDataTick(sender As Object, e As EventArgs)
 
 	' CONVERSTION TODAS LAS VARIABLES
 	
@@ -482,8 +482,8 @@ Sub Timer2Tick(sender As Object, e As EventArgs)
 		sBestLapTime = "-------"
 	End If
 	
-	' A non-empty sLastLapTimeOrig replaces the last lap string built in Timer9Tick. An empty one
-	' replaces it with dashes.
+	' A non-empty sLastLapTimeOrig replaces the last lap string built in Timer_iRacingTick. An empty
+	' one replaces it with dashes.
 	If sLastLapTimeOrig = "" Then 
 		sLastLapTime = "-------"
 	Else 
@@ -491,7 +491,7 @@ Sub Timer2Tick(sender As Object, e As EventArgs)
 		sLastLapTimeComp = sLastLapTimeOrig
 	End If
 	
-	' A zero split hides any string built in Timer9Tick.
+	' A zero split hides any string built in Timer_iRacingTick.
 	If SplitTime = 0 Then
 		sSplitTime = "-------"
 	End If

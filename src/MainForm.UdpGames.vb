@@ -36,7 +36,7 @@ Partial Public Class MainForm
 	''' <summary>
 	''' Live For Speed: one OutGauge datagram, little-endian.
 	''' </summary>
-	Sub Timer3Tick(sender As Object, e As EventArgs)
+	Sub Timer_LFSTick(sender As Object, e As EventArgs)
 		Try
 			Dim datos As Byte() = LeerUltimoDatagrama()
 			If datos Is Nothing Then Exit Sub
@@ -60,14 +60,14 @@ Partial Public Class MainForm
 	''' Dirt Rally, F1 2012 and F1 2013 send the engine rate in tenths of the rpm, gear 0 for
 	''' neutral and 10 or below 0 for reverse.
 	''' </summary>
-	Sub Timer4Tick(sender As Object, e As EventArgs)
+	Sub Timer_CodemGenTick(sender As Object, e As EventArgs)
 		LeerCodemasters("Codemasters", 10, False)
 	End Sub
 
 	''' <summary>
 	''' F1 2016 sends the engine rate in rpm and gear 0 for reverse, 1 for neutral, 2 for first.
 	''' </summary>
-	Sub Timer11Tick(sender As Object, e As EventArgs)
+	Sub Timer_F12016Tick(sender As Object, e As EventArgs)
 		LeerCodemasters("F1 2016", 1, True)
 	End Sub
 
