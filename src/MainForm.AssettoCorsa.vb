@@ -217,14 +217,12 @@ Partial Public Class MainForm
 				
 				textBox3.Text = ""
 				' Offsets 120, 124, 128 and 132 are the same four floats just read into
-				' TyreGripFL..RR. When the loop ends, Orientation5X holds the value at offset 132.
+				' TyreGripFL..RR.
 				For i As Integer = 120 To 132 Step 4
 					Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(i, 4)
 						Dim byteArray(3) As Byte
 						mmvaConfig1.ReadArray(Of Byte)(0, byteArray, 0, byteArray.Length)
-						Orientation5X = BitConverter.ToSingle(byteArray, 0)
-						
-						textBox3.AppendText("Pos " & i & ": " & Orientation5X & vbNewLine)
+						textBox3.AppendText("Pos " & i & ": " & BitConverter.ToSingle(byteArray, 0) & vbNewLine)
 					End Using
 				Next
 				

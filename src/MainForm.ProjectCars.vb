@@ -488,15 +488,14 @@ Partial Public Class MainForm
 
                     ' The box is cleared first so it holds only the latest dump. It dumps 150
                     ' consecutive 4-byte values from offsets 0 to 596, each decoded as Int32
-                    ' whatever the field's real type, and passed through Orientation2X.
+                    ' whatever the field's real type.
                     textBox3.Text = ""
 
                     For i = 0 To 596 Step 4
                         Using mma As MemoryMappedFiles.MemoryMappedViewAccessor = mmf.CreateViewAccessor(i, 4)
                             Dim buffer2(3) As Byte
                             mma.ReadArray(0, buffer2, 0, buffer2.Length)
-                            Orientation2X = BitConverter.ToInt32(buffer2, 0)
-                            textBox3.AppendText("Pos " & i & ": " & Orientation2X & vbCrLf)
+                            textBox3.AppendText("Pos " & i & ": " & BitConverter.ToInt32(buffer2, 0) & vbCrLf)
                         End Using
                     Next
                 End If

@@ -184,8 +184,7 @@ Partial Public Class MainForm
                         Using accessor13 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(pos, 1)
                             ReDim bytes(3)
                             accessor13.ReadArray(0, bytes, 0, bytes.Length)
-                            Orientation2X = CStr(BitConverter.ToInt32(bytes, 0))
-                            textBox3.AppendText("Pos " & pos & ": " & Orientation2X & vbNewLine)
+                            textBox3.AppendText("Pos " & pos & ": " & BitConverter.ToInt32(bytes, 0) & vbNewLine)
                         End Using
                     Next
                 End If

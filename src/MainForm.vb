@@ -187,14 +187,6 @@ Partial Public Class MainForm
 	Public sTestVar As String
 	Public TestVar As String
 
-    Public OrientationX As Double
-    Public Orientation2X As String
-    Public Orientation3X As Boolean
-    Public Orientation4X As Integer
-    Public Orientation5X As Single
-    Public Orientation6X As Short
-
-
     ''' <summary>
     ''' Each offset_ field is named after the value field it pairs with. Keep the names in step when
     ''' adding or renaming a value so the pairing stays readable.
