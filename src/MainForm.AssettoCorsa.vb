@@ -327,11 +327,11 @@ Partial Public Class MainForm
 					nCurrentTime = BitConverter.ToInt32(byteArraySTime, 0)
 					' A value of -1 is treated as no time and is shown as 00:00.000.
 					If (nCurrentTime = -1) Then nCurrentTime = 0
-					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nCurrentTime))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(nCurrentTime)
 					' Only the minutes, seconds and milliseconds components are used, so hours are
 					' dropped. For example, 83456 ms shows as 01:23.456, and 3723000 ms shows as
 					' 02:03.000.
-					sCurrentTime = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					sCurrentTime = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(144, 4)
@@ -339,8 +339,8 @@ Partial Public Class MainForm
 					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayLastLap, 0, byteArrayLastLap.Length)
 					nLastLapTime = BitConverter.ToInt32(byteArrayLastLap, 0)
 					If (nLastLapTime = -1) Then nLastLapTime = 0
-					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nLastLapTime))
-					sLastLapTimeComp = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(nLastLapTime)
+					sLastLapTimeComp = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(148, 4)
@@ -348,11 +348,11 @@ Partial Public Class MainForm
 					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayBestLap, 0, byteArrayBestLap.Length)
 					nBestLapTime = BitConverter.ToInt32(byteArrayBestLap, 0)
 					If (nBestLapTime = -1) Then nBestLapTime = 0
-					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nBestLapTime))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(nBestLapTime)
 					' sBestLapTime is the same time without separators, for example "0123456",
 					' while sBestLapTimeComp is "01:23.456".
-					sBestLapTime = t.Minutes.ToString().PadLeft(2,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
-					sBestLapTimeComp = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					sBestLapTime = t.Minutes.ToString().PadLeft(2, "0"c) & t.Seconds.ToString().PadLeft(2, "0"c) & t.Milliseconds.ToString().PadLeft(3, "0"c)
+					sBestLapTimeComp = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(136, 4)
@@ -380,8 +380,8 @@ Partial Public Class MainForm
 					' milliseconds.
 					TimeRemaining = BitConverter.ToSingle(byteArrayTR, 0)
 					If (TimeRemaining = -1) Then TimeRemaining = 0
-					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(TimeRemaining))
-					sTimeRemaining = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(TimeRemaining)
+					sTimeRemaining = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(164, 4)
@@ -399,18 +399,18 @@ Partial Public Class MainForm
 					' sector value leaves all three unchanged.
 					If (nCurrentSector = 1) Then
 						nCurrentS1 = BitConverter.ToInt32(byteArraySplit1, 0)
-						Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nCurrentS1))
-						sCurrentS1 = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+						Dim t As TimeSpan = TimeSpan.FromMilliseconds(nCurrentS1)
+						sCurrentS1 = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 					End If
 					If (nCurrentSector = 2) Then
 						nCurrentS2 = BitConverter.ToInt32(byteArraySplit1, 0)
-						Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nCurrentS2))
-						sCurrentS2 = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+						Dim t As TimeSpan = TimeSpan.FromMilliseconds(nCurrentS2)
+						sCurrentS2 = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 					End If
 					If (nCurrentSector = 0) Then
 						nCurrentS3 = BitConverter.ToInt32(byteArraySplit1, 0)
-						Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(nCurrentS3))
-						sCurrentS3 = t.Minutes.ToString().PadLeft(2,Chr(48)) & ":" & t.Seconds.ToString().PadLeft(2,Chr(48)) & "." & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+						Dim t As TimeSpan = TimeSpan.FromMilliseconds(nCurrentS3)
+						sCurrentS3 = t.Minutes.ToString().PadLeft(2, "0"c) & ":" & t.Seconds.ToString().PadLeft(2, "0"c) & "." & t.Milliseconds.ToString().PadLeft(3, "0"c)
 					End If
 				End Using
 				
@@ -425,11 +425,11 @@ Partial Public Class MainForm
 						SplitTimeNeg = True
 					End If
 					' This value is in seconds, unlike the millisecond fields above.
-					Dim t As TimeSpan = TimeSpan.FromSeconds(CDbl(SplitTime))
-					sSplitTime = t.Minutes.ToString().PadLeft(2,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					Dim t As TimeSpan = TimeSpan.FromSeconds(SplitTime)
+					sSplitTime = t.Minutes.ToString().PadLeft(2, "0"c) & t.Seconds.ToString().PadLeft(2, "0"c) & t.Milliseconds.ToString().PadLeft(3, "0"c)
 					' A negative split pads minutes to one digit after the minus sign. For
 					' example, -2.5 s gives "-002500", while +2.5 s gives "0002500".
-					If (SplitTimeNeg) Then sSplitTime = "-" & t.Minutes.ToString().PadLeft(1,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					If (SplitTimeNeg) Then sSplitTime = "-" & t.Minutes.ToString().PadLeft(1, "0"c) & t.Seconds.ToString().PadLeft(2, "0"c) & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(140, 4)
@@ -438,8 +438,8 @@ Partial Public Class MainForm
 					' Offset 140 holds the current lap time as whole milliseconds, as read above.
 					SplitTimeAhead = BitConverter.ToInt32(byteArraySplit2, 0)
 					If (SplitTimeAhead = -1) Then SplitTimeAhead = 0
-					Dim t As TimeSpan = TimeSpan.FromMilliseconds(CDbl(SplitTimeAhead))
-					sSplitTimeAhead = t.Minutes.ToString().PadLeft(2,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					Dim t As TimeSpan = TimeSpan.FromMilliseconds(SplitTimeAhead)
+					sSplitTimeAhead = t.Minutes.ToString().PadLeft(2, "0"c) & t.Seconds.ToString().PadLeft(2, "0"c) & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(0, 4)
@@ -447,8 +447,8 @@ Partial Public Class MainForm
 					mmvaConfig1.ReadArray(Of Byte)(0, byteArraySplit2, 0, byteArraySplit2.Length)
 					SplitTimeBehind = BitConverter.ToSingle(byteArraySplit2, 0)
 					If (SplitTimeBehind = -1) Then SplitTimeBehind = 0
-					Dim t As TimeSpan = TimeSpan.FromSeconds(CDbl(SplitTimeBehind))
-					sSplitTimeBehind = t.Minutes.ToString().PadLeft(2,Chr(48)) & t.Seconds.ToString().PadLeft(2,Chr(48)) & t.Milliseconds.ToString().PadLeft(3,Chr(48))
+					Dim t As TimeSpan = TimeSpan.FromSeconds(SplitTimeBehind)
+					sSplitTimeBehind = t.Minutes.ToString().PadLeft(2, "0"c) & t.Seconds.ToString().PadLeft(2, "0"c) & t.Milliseconds.ToString().PadLeft(3, "0"c)
 				End Using
 				
 				label2.Text = "Connected to game"

@@ -49,7 +49,7 @@ Partial Public Class MainForm
                 Using accessor13 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((84 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
                     accessor13.ReadArray(0, bytes, 0, bytes.Length)
-                    TimeRemaining = CDbl(BitConverter.ToDouble(bytes, 0))
+                    TimeRemaining = BitConverter.ToDouble(bytes, 0)
                     ' The double is narrowed to Single first. FromSeconds throws on NaN, which
                     ' ends in the generic Catch. Only the Minutes component is shown, so hours are
                     ' dropped: 3725.5 s gives "02:05.500".
