@@ -79,7 +79,6 @@ Public Partial Class Config_iFP
 
   Public Sub Timer_SearchCOMTick(sender As Object, e As EventArgs)
     Dim respuesta As String
-    Dim tFinNow As DateTime = Now
     ' Every port is probed on every tick, including after a device has been found. If more than
     ' one port gives an accepted reply, the last one probed becomes ComVolante.
     For Each puertoname As String In My.Computer.Ports.SerialPortNames

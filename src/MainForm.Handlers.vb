@@ -5,14 +5,14 @@ Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
 Sub CmdconClick(sender As Object, e As EventArgs)
-	Dim iws As String
-	iws = CStr(cmbsel.SelectedItem)
+	Dim puertoElegido As String
+	puertoElegido = CStr(cmbsel.SelectedItem)
 	' Because of the Or, a non-empty ComVolante alone also lets this block run.
-	If iws <> "" Or ComVolante <> "" Then
+	If puertoElegido <> "" Or ComVolante <> "" Then
 		' The button caption is the connection state, so these exact texts decide whether this
 		' click opens or closes the port.
 		If Me.cmdcon.Text = "Connect" Then
-			Me.puerto.PortName = iws
+			Me.puerto.PortName = puertoElegido
 			Me.puerto.Open
 			' Bytes left over from a previous session are dropped before the timer starts using
 			' the port.
@@ -50,11 +50,11 @@ End Sub
 ''' This mirrors CmdconClick for the tachometer port and its single timer.
 ''' </summary>
 Sub CmdcontacoClick(sender As Object, e As EventArgs)
-	Dim iwsT As String
-	iwsT = CStr(cmbcomtaco.SelectedItem)
-	If iwsT <> "" Or ComTacometro <> "" Then
+	Dim puertoElegido As String
+	puertoElegido = CStr(cmbcomtaco.SelectedItem)
+	If puertoElegido <> "" Or ComTacometro <> "" Then
 		If Me.cmdcontaco.Text = "Connect" Then
-			Me.puerto2.PortName = iwsT
+			Me.puerto2.PortName = puertoElegido
 			Me.puerto2.Open
 			Me.puerto2.DiscardInBuffer
 			Me.puerto2.DiscardOutBuffer
@@ -88,11 +88,11 @@ End Sub
 ''' The display port drives two timers, which are always started and stopped together.
 ''' </summary>
 Sub CmdcondisClick(sender As Object, e As EventArgs)
-	Dim iwsD As String
-	iwsD = CStr(cmbcomdis.SelectedItem)
-	If iwsD <> "" Or ComTFT <> "" Then
+	Dim puertoElegido As String
+	puertoElegido = CStr(cmbcomdis.SelectedItem)
+	If puertoElegido <> "" Or ComTFT <> "" Then
 		If Me.cmdcondis.Text = "Connect" Then
-			Me.puerto3.PortName = iwsD
+			Me.puerto3.PortName = puertoElegido
 			Me.puerto3.Open
 			Me.puerto3.DiscardInBuffer
 			Me.puerto3.DiscardOutBuffer
@@ -571,12 +571,10 @@ Sub Timer_ConvertDataTick(sender As Object, e As EventArgs)
 	
 	' CAMPO TEXTO DE DEBUG
 	
-	dim myDate as Date = Now
-	
 	' The box is cleared on each tick, so it shows only the latest snapshot.
 	if (LogDebug) then
 		textBox1.Text = ""
-		textBox1.AppendText(myDate.ToString("T") + vbCrLf)
+		textBox1.AppendText(Now.ToString("T") + vbCrLf)
 		textBox1.AppendText("Fuel Level      :" & (fuellevel) & vbCrLf)
 		textBox1.AppendText("Last Fuel Level :" & (LastFuelLevel) & vbCrLf)
 		textBox1.AppendText("Fuel Last Lap   :" & (FuelLastLap) & vbCrLf)
