@@ -22,9 +22,9 @@ Partial Public Class MainForm
             ' when no mapping of that name exists, which the first Catch handles.
             Using MemoryMappedFileRFactor2 As System.IO.MemoryMappedFiles.MemoryMappedFile = System.IO.MemoryMappedFiles.MemoryMappedFile.OpenExisting(Mapname)
                 ' Get number of vehicles.
-                Using accessor10 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(112, 4)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(112, 4)
                     ReDim bytes(3)
-                    accessor10.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     ' If this is zero or negative, the loop below does not run and PlayerSlot
                     ' keeps its previous value.
                     NumVehicles = BitConverter.ToInt32(bytes, 0)
@@ -35,9 +35,9 @@ Partial Public Class MainForm
                     ' The player flag is at 752 + 584 * i. For i = 2 that is 752 + 1168 = 1920. If
                     ' several vehicles are flagged, the last one wins. If none is flagged,
                     ' PlayerSlot is not changed.
-                    Using AccessorBufferPlayerSlot2 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((752 + (584 * i)), 1)
+                    Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((752 + (584 * i)), 1)
                         ReDim bytes(0)
-                        AccessorBufferPlayerSlot2.ReadArray(0, bytes, 0, bytes.Length)
+                        accessor.ReadArray(0, bytes, 0, bytes.Length)
                         ' Any nonzero byte reads as True.
                         IsPlayer = BitConverter.ToBoolean(bytes, 0)
                         If IsPlayer Then PlayerSlot = i
@@ -46,105 +46,105 @@ Partial Public Class MainForm
 
                 ' Player fields sit at a base offset plus PlayerSlot * 584. For slot 3 this is 84
                 ' + 1752 = 1836.
-                Using accessor13 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((84 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((84 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor13.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     TimeRemaining = BitConverter.ToDouble(bytes, 0)
                     ' The double is narrowed to Single first. FromSeconds throws on NaN, which
                     ' ends in the generic Catch. Only the Minutes component is shown, so hours are
                     ' dropped: 3725.5 s gives "02:05.500".
-                    Dim span8 As TimeSpan = TimeSpan.FromSeconds(TimeRemaining)
-                    sTimeRemaining = span8.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
-                      span8.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                      span8.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(TimeRemaining)
+                    sTimeRemaining = span.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
+                      span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                      span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
-                Using accessor7 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((92 + (PlayerSlot * 584)), 4)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((92 + (PlayerSlot * 584)), 4)
                     ReDim bytes(3)
-                    accessor7.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     LapsInEvent = BitConverter.ToInt32(bytes, 0)
                 End Using
-                Using accessor5 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((656 + (PlayerSlot * 584)), 4)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((656 + (PlayerSlot * 584)), 4)
                     ReDim bytes(3)
-                    accessor5.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     ' Four bytes are read, but only the first two form the lap count.
                     CurrentLap = BitConverter.ToInt16(bytes, 0)
                 End Using
-                Using accessor2 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((755 + (PlayerSlot * 584)), 1)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((755 + (PlayerSlot * 584)), 1)
                     ReDim bytes(3)
-                    accessor2.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     RacePosition = BitConverter.ToInt32(bytes, 0)
                 End Using
-                Using accessor8 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((732 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((732 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor8.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     CurrentS1 = BitConverter.ToDouble(bytes, 0)
                     ' A value of exactly -1 is shown as "00:00.000". The same rule applies to the
                     ' other sector and lap times below.
                     If CurrentS1 = -1 Then CurrentS1 = 0
-                    Dim span1 As TimeSpan = TimeSpan.FromSeconds(CurrentS1)
-                    sCurrentS1 = span1.Minutes.ToString().PadLeft(2, "0"c) & ":" &
-                        span1.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span1.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(CurrentS1)
+                    sCurrentS1 = span.Minutes.ToString().PadLeft(2, "0"c) & ":" &
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
-                Using accessor8b As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((740 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((740 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor8b.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     CurrentS2 = BitConverter.ToDouble(bytes, 0)
                     If CurrentS2 = -1 Then CurrentS2 = 0
-                    Dim span1 As TimeSpan = TimeSpan.FromSeconds(CurrentS2)
-                    sCurrentS2 = span1.Minutes.ToString().PadLeft(2, "0"c) & ":" &
-                        span1.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span1.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(CurrentS2)
+                    sCurrentS2 = span.Minutes.ToString().PadLeft(2, "0"c) & ":" &
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
 
-                Using accessor9 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((684 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((684 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor9.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     FastestS1 = BitConverter.ToDouble(bytes, 0)
                     If FastestS1 = -1 Then FastestS1 = 0
-                    Dim span3 As TimeSpan = TimeSpan.FromSeconds(FastestS1)
-                        sFastestS1 = span3.Minutes.ToString().PadLeft(2, "0"c) & ":" &
-                        span3.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span3.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(FastestS1)
+                        sFastestS1 = span.Minutes.ToString().PadLeft(2, "0"c) & ":" &
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
-                Using accessor9b As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((692 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((692 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor9b.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     FastestS2 = BitConverter.ToDouble(bytes, 0)
                     If FastestS2 = -1 Then FastestS2 = 0
-                    Dim span3 As TimeSpan = TimeSpan.FromSeconds(FastestS2)
-                    sFastestS2 = span3.Minutes.ToString().PadLeft(2, "0"c) & ":" &
-                        span3.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span3.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(FastestS2)
+                    sFastestS2 = span.Minutes.ToString().PadLeft(2, "0"c) & ":" &
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
 
-                Using accessor3 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((700 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((700 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor3.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     BestLapTime = BitConverter.ToDouble(bytes, 0)
                     If BestLapTime = -1 Then BestLapTime = 0
-                    Dim span1 As TimeSpan = TimeSpan.FromSeconds(BestLapTime)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(BestLapTime)
                     ' This form has no separators: 83.456 s gives "0123456". The Comp form gives
                     ' "01:23.456".
-                    sBestLapTime = span1.Minutes.ToString().PadLeft(2, "0"c) & span1.Seconds.ToString().PadLeft(2, "0"c) & span1.Milliseconds.ToString().PadLeft(3, "0"c)
-                    sBestLapTimeComp = span1.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
-                        span1.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span1.Milliseconds.ToString().PadLeft(3, "0"c)
+                    sBestLapTime = span.Minutes.ToString().PadLeft(2, "0"c) & span.Seconds.ToString().PadLeft(2, "0"c) & span.Milliseconds.ToString().PadLeft(3, "0"c)
+                    sBestLapTimeComp = span.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
-                Using accessor4 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((724 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((724 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor4.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     LastLapTime = BitConverter.ToDouble(bytes, 0)
                     If LastLapTime = -1 Then LastLapTime = 0
-                    Dim span2 As TimeSpan = TimeSpan.FromSeconds(LastLapTime)
-                    sLastLapTime = span2.Minutes.ToString().PadLeft(2, "0"c) & span2.Seconds.ToString().PadLeft(2, "0"c) & span2.Milliseconds.ToString().PadLeft(3, "0"c)
-                    sLastLapTimeComp = span2.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
-                    span2.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                    span2.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(LastLapTime)
+                    sLastLapTime = span.Minutes.ToString().PadLeft(2, "0"c) & span.Seconds.ToString().PadLeft(2, "0"c) & span.Milliseconds.ToString().PadLeft(3, "0"c)
+                    sLastLapTimeComp = span.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
+                    span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                    span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
-                Using accessor12 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((788 + (PlayerSlot * 584)), 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor((788 + (PlayerSlot * 584)), 8)
                     ReDim bytes(7)
-                    accessor12.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     SplitTimeBehind = BitConverter.ToDouble(bytes, 0)
                     ' First -1 becomes 0, then any other negative value is made positive. So the
                     ' gap is never negative, and -1.25 shows as "00:01.250". The sign is not kept
@@ -153,24 +153,24 @@ Partial Public Class MainForm
                     If SplitTimeBehind < 0 Then
                         SplitTimeBehind = Math.Abs(SplitTimeBehind)
                     End If
-                    Dim span6 As TimeSpan = TimeSpan.FromSeconds(SplitTimeBehind)
-                    sSplitTimeBehind = span6.Minutes.ToString().PadLeft(2, "0"c) & span6.Seconds.ToString().PadLeft(2, "0"c) & span6.Milliseconds.ToString().PadLeft(3, "0"c)
-                    sSplitTimeBehindComp = span6.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
-                        span6.Seconds.ToString().PadLeft(2, "0"c) & "." &
-                        span6.Milliseconds.ToString().PadLeft(3, "0"c)
+                    Dim span As TimeSpan = TimeSpan.FromSeconds(SplitTimeBehind)
+                    sSplitTimeBehind = span.Minutes.ToString().PadLeft(2, "0"c) & span.Seconds.ToString().PadLeft(2, "0"c) & span.Milliseconds.ToString().PadLeft(3, "0"c)
+                    sSplitTimeBehindComp = span.Minutes.ToString().PadLeft(2, "0"c) & ":" & _
+                        span.Seconds.ToString().PadLeft(2, "0"c) & "." &
+                        span.Milliseconds.ToString().PadLeft(3, "0"c)
                 End Using
                 ' The temperatures are at fixed offsets outside the vehicle records.
-                Using accessor11 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(236, 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(236, 8)
                     ReDim bytes(7)
-                    accessor11.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     AmbientTemp = BitConverter.ToDouble(bytes, 0)
                     ' CInt rounds half to even, so 22.5 becomes 22 and 23.5 becomes 24. The result
                     ' is stored back as Single.
                     AmbientTemp = CInt(AmbientTemp)
                 End Using
-                Using accessor12 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(244, 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(244, 8)
                     ReDim bytes(7)
-                    accessor12.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     TrackTemp = BitConverter.ToDouble(bytes, 0)
                     TrackTemp = CInt(TrackTemp)
                 End Using
@@ -181,9 +181,9 @@ Partial Public Class MainForm
                     ' This loop covers one absolute offset, 755. That is the race-position byte of
                     ' vehicle slot 0, not of PlayerSlot.
                     For pos As Integer = 755 To 755
-                        Using accessor13 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(pos, 1)
+                        Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(pos, 1)
                             ReDim bytes(3)
-                            accessor13.ReadArray(0, bytes, 0, bytes.Length)
+                            accessor.ReadArray(0, bytes, 0, bytes.Length)
                             textBox3.AppendText("Pos " & pos & ": " & BitConverter.ToInt32(bytes, 0) & vbNewLine)
                         End Using
                     Next
@@ -217,50 +217,50 @@ Partial Public Class MainForm
         Try
             Using MemoryMappedFileRFactor2 As System.IO.MemoryMappedFiles.MemoryMappedFile = System.IO.MemoryMappedFiles.MemoryMappedFile.OpenExisting(Mapname)
                 Dim vehiculo As Integer = 16 + (PlayerSlot * 1888)
-                Using accessor1 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 184, 24)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 184, 24)
                     ReDim bytes(23)
-                    accessor1.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     ' The speed is the length of the x, y, z velocity, times 3.6 for km/h.
                     velocidad = CInt(Math.Sqrt(BitConverter.ToDouble(bytes, 0) ^ 2 + BitConverter.ToDouble(bytes, 8) ^ 2 + BitConverter.ToDouble(bytes, 16) ^ 2) * 3.6)
                 End Using
-                Using accessor2 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 352, 4)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 352, 4)
                     ReDim bytes(3)
-                    accessor2.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     marcha = BitConverter.ToInt32(bytes, 0)
                     sMarcha = marcha.ToString
                     If sMarcha = "0" Then sMarcha = "n"
                     If sMarcha = "-1" Then sMarcha = "r"
                 End Using
-                Using accessor3 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 356, 24)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 356, 24)
                     ReDim bytes(23)
-                    accessor3.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     ' Engine rpm, water and oil temperature (in Celsius here) follow each other.
                     revoluciones = CInt(BitConverter.ToDouble(bytes, 0))
                     WaterTempCelsius = CInt(BitConverter.ToDouble(bytes, 8))
                     OilTempCelsius = CInt(BitConverter.ToDouble(bytes, 16))
                 End Using
-                Using accessor4 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 524, 16)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 524, 16)
                     ReDim bytes(15)
-                    accessor4.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     fuellevel = Format(BitConverter.ToDouble(bytes, 0), "0.00")
                     maxrevoluciones = CInt(BitConverter.ToDouble(bytes, 8))
                 End Using
-                Using accessor5 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 608, 8)
+                Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 608, 8)
                     ReDim bytes(7)
-                    accessor5.ReadArray(0, bytes, 0, bytes.Length)
+                    accessor.ReadArray(0, bytes, 0, bytes.Length)
                     fuelcapacity = CInt(BitConverter.ToDouble(bytes, 0))
                 End Using
                 ' Four wheel records of 260 bytes from 848, in the order FL, FR, RL, RR: the brake
                 ' temperature at 24 and the tread's left, centre and right temperatures at 128.
                 For rueda As Integer = 0 To 3
-                    Using accessor6 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 24, 8)
+                    Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 24, 8)
                         ReDim bytes(7)
-                        accessor6.ReadArray(0, bytes, 0, bytes.Length)
+                        accessor.ReadArray(0, bytes, 0, bytes.Length)
                         temperaturas(4 + rueda) = CInt(BitConverter.ToDouble(bytes, 0) - 273.15)
                     End Using
-                    Using accessor7 As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 128, 24)
+                    Using accessor As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = MemoryMappedFileRFactor2.CreateViewAccessor(vehiculo + 848 + (rueda * 260) + 128, 24)
                         ReDim bytes(23)
-                        accessor7.ReadArray(0, bytes, 0, bytes.Length)
+                        accessor.ReadArray(0, bytes, 0, bytes.Length)
                         temperaturas(rueda) = CInt((BitConverter.ToDouble(bytes, 0) + BitConverter.ToDouble(bytes, 8) + BitConverter.ToDouble(bytes, 16)) / 3 - 273.15)
                     End Using
                 Next
