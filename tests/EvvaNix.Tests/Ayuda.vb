@@ -33,7 +33,7 @@ Module Ayuda
 	End Sub
 
 	Function Puerto(nombre As String) As Integer
-		Return CInt(GetType(MainForm).Assembly.GetType("EvvaNix.Module1").GetField(nombre).GetValue(Nothing))
+		Return CInt(GetType(MainForm).Assembly.GetType("EvvaNix.PuertosUDP").GetField(nombre).GetValue(Nothing))
 	End Function
 
 	''' <summary>Waits up to five seconds for a device to receive a message that starts with inicio.</summary>

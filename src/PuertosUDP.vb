@@ -1,4 +1,4 @@
-Module Module1
+Module PuertosUDP
     ''' <summary>
     ''' Shared program-wide; Config_Port loads and saves these through ports.ini.
     ''' </summary>
