@@ -190,29 +190,29 @@ Partial Public Class MainForm
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(120, 4)
-					Dim byteArrayRideFL(3) As Byte
-					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayRideFL, 0, byteArrayRideFL.Length)
+					Dim byteArrayGripFL(3) As Byte
+					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayGripFL, 0, byteArrayGripFL.Length)
 					' The four grip values are kept unrounded, unlike the temperatures and
 					' pressures.
-					TyreGripFL = BitConverter.ToSingle(byteArrayRideFL, 0)
+					TyreGripFL = BitConverter.ToSingle(byteArrayGripFL, 0)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(124, 4)
-					Dim byteArrayRideFR(3) As Byte
-					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayRideFR, 0, byteArrayRideFR.Length)
-					TyreGripFR = BitConverter.ToSingle(byteArrayRideFR, 0)
+					Dim byteArrayGripFR(3) As Byte
+					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayGripFR, 0, byteArrayGripFR.Length)
+					TyreGripFR = BitConverter.ToSingle(byteArrayGripFR, 0)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(128, 4)
-					Dim byteArrayRideRL(3) As Byte
-					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayRideRL, 0, byteArrayRideRL.Length)
-					TyreGripRL = BitConverter.ToSingle(byteArrayRideRL, 0)
+					Dim byteArrayGripRL(3) As Byte
+					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayGripRL, 0, byteArrayGripRL.Length)
+					TyreGripRL = BitConverter.ToSingle(byteArrayGripRL, 0)
 				End Using
 				
 				Using mmvaConfig1 As MemoryMappedViewAccessor = mmfConfig.CreateViewAccessor(132, 4)
-					Dim byteArrayRideRR(3) As Byte
-					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayRideRR, 0, byteArrayRideRR.Length)
-					TyreGripRR = BitConverter.ToSingle(byteArrayRideRR, 0)
+					Dim byteArrayGripRR(3) As Byte
+					mmvaConfig1.ReadArray(Of Byte)(0, byteArrayGripRR, 0, byteArrayGripRR.Length)
+					TyreGripRR = BitConverter.ToSingle(byteArrayGripRR, 0)
 				End Using
 				
 				textBox3.Text = ""
